@@ -46,5 +46,22 @@ namespace MSCAPICOMSignerV2
             Finalize();
             System.GC.SuppressFinalize(this);
         }
+
+
+        /// <summary>
+        /// Unadvises every sink helper's cookie and lets go of the connection point.
+        /// </summary>
+        public void Finalize()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint == null)
+                    return;
+                foreach (__MSCAPICOMWrapperV2_SinkHelper sink in m_aEventSinkHelpers)
+                    m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                Marshal.ReleaseComObject(m_ConnectionPoint);
+                m_ConnectionPoint = null;
+            }
+        }
     }
 }
