@@ -50,6 +50,16 @@ Friend Module Harness
     End Sub
 
     ''' <summary>
+    ''' Chooses a new results folder through the folder button, as the user does.
+    ''' </summary>
+    Friend Function ChooseFolder(ByVal aForm As v) As String
+        Dim aFolder As String = NewFolder()
+        aForm.FolderBrowserDialog1.SelectedPath = aFolder
+        Click(aForm.BtnSelectFolder)
+        Return aFolder
+    End Function
+
+    ''' <summary>
     ''' Clicks the button: each box or dialog that it opens gets the next answer (OK when none is
     ''' left). Gives back the texts that they showed.
     ''' </summary>

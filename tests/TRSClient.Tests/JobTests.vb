@@ -118,9 +118,7 @@ Public Class JobTests
     <Fact>
     Public Sub ChooseFolder_SetsItAndMakesItsSubfolders()
         Using aForm As v = OpenForm()
-            Dim aFolder As String = NewFolder()
-            aForm.FolderBrowserDialog1.SelectedPath = aFolder
-            Click(aForm.BtnSelectFolder)
+            Dim aFolder As String = ChooseFolder(aForm)
             Assert.Equal(aFolder & "\", aForm.txtSaveDir.Text)
             Assert.True(Directory.Exists(Path.Combine(aFolder, "Logs")))
             Assert.True(Directory.Exists(Path.Combine(aFolder, "SubmissionList")))
@@ -130,9 +128,7 @@ Public Class JobTests
     <Fact>
     Public Sub ExportMessages_WritesEveryLine()
         Using aForm As v = OpenForm()
-            Dim aFolder As String = NewFolder()
-            aForm.FolderBrowserDialog1.SelectedPath = aFolder
-            Click(aForm.BtnSelectFolder)
+            Dim aFolder As String = ChooseFolder(aForm)
             Click(aForm.btnCheckServiceStatus)
             Click(aForm.btnCheckServiceStatus)
             Dim aShown As List(Of String) = Click(aForm.btnExportMessages)
@@ -146,9 +142,7 @@ Public Class JobTests
     <Fact>
     Public Sub SaveList_WritesRefnoAndConditionLines()
         Using aForm As v = OpenForm()
-            Dim aFolder As String = NewFolder()
-            aForm.FolderBrowserDialog1.SelectedPath = aFolder
-            Click(aForm.BtnSelectFolder)
+            Dim aFolder As String = ChooseFolder(aForm)
             Invoke(aForm, "AddNewRef", "TRS000101", "0")
             Invoke(aForm, "AddNewRef", "TRS000102", "5")
             Click(aForm.btnSaveSubmissions)
