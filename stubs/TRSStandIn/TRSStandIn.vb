@@ -43,17 +43,15 @@ Public Module TRSStandIn
     End Sub
 
     Private Sub Answer(ByVal aContext As HttpListenerContext)
-        Dim aOperation As String = ""
-        Dim aReply As String
         Try
             Dim aRequest As New XmlDocument
             aRequest.Load(aContext.Request.InputStream)
             Dim ns As New XmlNamespaceManager(aRequest.NameTable)
             ns.AddNamespace("soap", SOAP_NAMESPACE)
             Dim aCall As XmlNode = aRequest.SelectSingleNode("/soap:Envelope/soap:Body/*", ns)
-            aOperation = aCall.LocalName
+            Dim aOperation As String = aCall.LocalName
             Dim aArgument As XmlNode = aCall.SelectSingleNode("*[local-name()='String_1']")
-            aReply = Reply(aOperation, If(aArgument Is Nothing, "", aArgument.InnerText))
+            Dim aReply As String = Reply(aOperation, If(aArgument Is Nothing, "", aArgument.InnerText))
             Send(aContext, 200, "<" & aOperation & "Response xmlns=""" & TRS_NAMESPACE & """><result>" & Global.System.Security.SecurityElement.Escape(aReply) & "</result></" & aOperation & "Response>")
         Catch ex As Exception
             Send(aContext, 500, "<soap:Fault><faultcode>soap:Server</faultcode><faultstring>" & Global.System.Security.SecurityElement.Escape(ex.Message) & "</faultstring></soap:Fault>")

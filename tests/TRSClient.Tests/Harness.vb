@@ -111,13 +111,7 @@ Friend Module Harness
     ''' Calls one of the form's own private members, or raises a control's event.
     ''' </summary>
     Friend Function Invoke(ByVal aTarget As Object, ByVal aName As String, ParamArray aArguments() As Object) As Object
-        Dim aType As Type = aTarget.GetType()
-        Dim aMethod As MethodInfo = Nothing
-        Do While aMethod Is Nothing
-            aMethod = aType.GetMethod(aName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
-            aType = aType.BaseType
-        Loop
-        Return aMethod.Invoke(aTarget, aArguments)
+        Return aTarget.GetType().GetMethod(aName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(aTarget, aArguments)
     End Function
 
     ''' <summary>
