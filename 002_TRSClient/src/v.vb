@@ -110,9 +110,9 @@ Public Class v
                 Dim DataToSign As Byte() = New Byte(aStream.Length - 1) {}
                 rStream.BaseStream.Read(DataToSign, 0, aStream.Length)
                 i = "5"
-                ' The bytes are decoded with the system ANSI code page before they are passed to
-                ' Sign as a string.
-                Dim res As String = System.Text.Encoding.Default.GetString(DataToSign)
+                ' The bytes are decoded as UTF-8, as IsUtf8Encoded tells the signer, before they
+                ' are passed to Sign as a string.
+                Dim res As String = System.Text.Encoding.UTF8.GetString(DataToSign)
 
                 i = "6"
                 ' Only a return value of 1 counts as a successful signature.
@@ -152,6 +152,7 @@ Public Class v
             Catch ex As Exception
                 MsgBox("btnCAPICOMSign_Click." & "Πρόβλημα στην δηνιουργία της υπογράφής!" & "(" + i + ")" & vbCrLf & ex.Message)
             Finally
+                If aStream IsNot Nothing Then aStream.Close()
                 rStream = Nothing
                 aStream = Nothing
             End Try
@@ -207,6 +208,7 @@ Public Class v
                 MsgBox("btnNETSign_Click.Πρόβλημα στην υποβολή των στοιχείων!" + "(" + i + ")" + vbCrLf + ex.Message)
                 AddInfoItem("btnNETSign_Click.Πρόβλημα στην υποβολή των στοιχείων!" + "(" + i + ")" + ex.Message)
             Finally
+                If aStream IsNot Nothing Then aStream.Close()
                 aStream = Nothing
             End Try
         End If
@@ -262,6 +264,7 @@ Public Class v
                 MsgBox("btnSendData_Click." & "Πρόβλημα στην υποβολή των στοιχείων!" + "(" + i + ")" & vbCrLf & ex.Message)
                 AddInfoItem("btnSendData_Click." & "Πρόβλημα στην υποβολή των στοιχείων!" + "(" + i + ")" + ex.Message)
             Finally
+                If aStream IsNot Nothing Then aStream.Close()
                 aStream = Nothing
             End Try
         End If
@@ -317,7 +320,7 @@ Public Class v
                 Dim xmlDoc As String = ""
                 ' CONDITION_FIRST_VALID is 4; rows below it are refused one by one, and the other
                 ' selected rows still go ahead.
-                If CInt(sCondition) >= 4 Then
+                If IsNumeric(sCondition) AndAlso CInt(sCondition) >= 4 Then
                     If C.GetSubmisionResults(txtTRSWSDL.Text.Trim, sRef, xmlDoc) Then
                         AddInfoItem(lsvRefNos.SelectedItems(i).Text + " Submission Results Received")
                         If SaveResultFile(sRef, xmlDoc) Then
@@ -338,7 +341,7 @@ Public Class v
             For Each lwi As ListViewItem In lsvRefNos.SelectedItems
                 ' Only rows whose results file was saved carry condition 9, so rows that failed
                 ' stay in the list.
-                If CDbl(lwi.SubItems(1).Text) = CONDITION_TO_REMOVE Then
+                If IsNumeric(lwi.SubItems(1).Text) AndAlso CDbl(lwi.SubItems(1).Text) = CONDITION_TO_REMOVE Then
                     lwi.Remove()
                 End If
             Next
@@ -548,6 +551,7 @@ Public Class v
                     Case MsgBoxResult.No
 
                     Case MsgBoxResult.Cancel
+                        rStream.Close()
                         Exit Sub
                 End Select
                 Try
@@ -567,6 +571,7 @@ Public Class v
                     MsgBox("Λάθος κατά το άνοιγμα του αρχείου!" & vbCrLf & ex.Message)
                     AddInfoItem("btnLoadSubMissions_Click.Error:" + ex.Message)
                 Finally
+                    rStream.Close()
                     rStream = Nothing
                     aStream = Nothing
                 End Try

@@ -1,4 +1,5 @@
 Imports Microsoft.Win32
+Imports System.Security.Cryptography.Pkcs
 
 ''' <summary>
 ''' One test a job of the program, through the main window as the user works it.
@@ -59,6 +60,12 @@ Public Class JobTests
             Assert.Contains("ACCEPTED", aResults)
             Assert.Contains("Signed by: O=HERMES Test, CN=TRS Test Signer", aResults)
             Assert.Contains("Lines reported: 2", aResults)
+            ' A UTF-8 file with Greek text is signed byte for byte, whatever the system code page.
+            ChooseReport(aForm, "T3;αγορά;100")
+            Assert.Empty(Click(aForm.btnCAPICOMSign))
+            Dim aSigned As New SignedCms
+            aSigned.Decode(Convert.FromBase64String(aForm.Signer.SignedData))
+            Assert.Equal(File.ReadAllBytes(aForm.txtSelectedFile.Text), aSigned.ContentInfo.Content)
         End Using
     End Sub
 
