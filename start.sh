@@ -5,7 +5,7 @@
 set -e
 cd "$(dirname "$0")"
 bash stubs/make-test-cert.sh
-for project in 002_TRSClient/src/TRSClient.vbproj stubs/SignerStandIn/SignerStandIn.csproj stubs/TRSStandIn/TRSStandIn.vbproj; do
+for project in TRSClient/src/TRSClient.vbproj stubs/SignerStandIn/SignerStandIn.csproj stubs/TRSStandIn/TRSStandIn.vbproj; do
     dotnet build "$project" -o out -nologo -v q > /dev/null
 done
 mono out/TRSStandIn.exe "${PORT:-8080}" &
