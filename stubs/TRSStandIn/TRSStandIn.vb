@@ -1,6 +1,6 @@
 ' A stand-in for the TRS service, which can't be had here: a small SOAP 1.1 server (RPC/literal,
 ' namespace http://trs.helex.gr/) on localhost that answers the four operations of the client's
-' proxy (pc00229.IFWS). It keeps the submissions in memory while it runs and works out each
+' proxy (TRSService.IFWS). It keeps the submissions in memory while it runs and works out each
 ' answer from what it was sent. Start: mono TRSStandIn.exe PORT
 Imports System.IO
 Imports System.Net

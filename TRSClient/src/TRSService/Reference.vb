@@ -8,7 +8,7 @@ Imports System.Web.Services
 Imports System.Web.Services.Protocols
 Imports System.Xml.Serialization
 
-Namespace pc00229
+Namespace TRSService
     
     ''' <summary>
     ''' SOAP client for the transaction reporting service. Each operation has a blocking form and an

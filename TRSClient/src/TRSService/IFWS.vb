@@ -1,4 +1,4 @@
-Namespace pc00229
+Namespace TRSService
 
     ''' <summary>
     ''' The form's calls to the service. Each points Url at the address it is given, hands the
