@@ -26,9 +26,9 @@ Friend Module Harness
     ''' Shows the main window pointed at the stand-in; fresh first drops the settings that an
     ''' earlier window left in the registry.
     ''' </summary>
-    Friend Function OpenForm(Optional ByVal fresh As Boolean = True) As v
+    Friend Function OpenForm(Optional ByVal fresh As Boolean = True) As frmMain
         If fresh Then Registry.LocalMachine.DeleteSubKeyTree(SETTINGS_KEY, False)
-        Dim aForm As New v
+        Dim aForm As New frmMain
         aForm.Show()
         If fresh Then aForm.txtTRSWSDL.Text = ServiceUrl
         Application.DoEvents()
@@ -42,7 +42,7 @@ Friend Module Harness
     ''' <summary>
     ''' Chooses a new report file with the text through button 1, as the user does.
     ''' </summary>
-    Friend Sub ChooseReport(ByVal aForm As v, ByVal aText As String)
+    Friend Sub ChooseReport(ByVal aForm As frmMain, ByVal aText As String)
         Dim aFile As String = Path.Combine(NewFolder(), "report.txt")
         File.WriteAllText(aFile, aText)
         aForm.OpenFileDialog1.FileName = aFile
@@ -52,7 +52,7 @@ Friend Module Harness
     ''' <summary>
     ''' Chooses a new results folder through the folder button, as the user does.
     ''' </summary>
-    Friend Function ChooseFolder(ByVal aForm As v) As String
+    Friend Function ChooseFolder(ByVal aForm As frmMain) As String
         Dim aFolder As String = NewFolder()
         aForm.FolderBrowserDialog1.SelectedPath = aFolder
         Click(aForm.BtnSelectFolder)
@@ -123,7 +123,7 @@ Friend Module Harness
         Return aResults
     End Function
 
-    Friend Function Rows(ByVal aForm As v) As String()
+    Friend Function Rows(ByVal aForm As frmMain) As String()
         Return aForm.lsvRefNos.Items.Cast(Of ListViewItem).Select(Function(r) r.Text & ";" & r.SubItems(1).Text & ";" & r.ImageIndex).ToArray()
     End Function
 End Module

@@ -22,7 +22,7 @@ Public Class JobTests
         End Using
         Assert.NotNull(aKey)
         Registry.LocalMachine.DeleteSubKeyTree(SETTINGS_KEY)
-        Using aForm As New v
+        Using aForm As New frmMain
             aForm.Show()
             Assert.Equal({"https://trs-server.example/trs/IFWSSoapHttpPort?wsdl", "EXMPGRAAXXX", "R0000000001", "C:\"},
                          {aForm.txtTRSWSDL.Text, aForm.txtReportingFirmIdentification.Text, aForm.txtReportingFirmSubmissionKey.Text, aForm.txtSaveDir.Text})
@@ -32,7 +32,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub CheckService_ShowsTheVersionAndTurnsGreen()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             Click(aForm.btnCheckServiceStatus)
             Assert.Equal("TRS Client - TRS Stand-in 1.0", aForm.Text)
             Assert.EndsWith("SYSTEM OK.TRS Stand-in 1.0", aForm.lstinfo.Items(0).ToString())
@@ -42,7 +42,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub ChooseFile_ShowsPathAndContent()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             ChooseReport(aForm, "T1;buy;100")
             Assert.EndsWith("report.txt", aForm.txtSelectedFile.Text)
             Assert.Equal("T1;buy;100", aForm.txtFileContent.Text)
@@ -51,7 +51,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub SignWithSignerControl_SendsASignedSubmission()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             ChooseReport(aForm, "T1;buy;100" & vbCrLf & "T2;sell;50")
             Assert.Empty(Click(aForm.btnCAPICOMSign))
             Dim aRow As ListViewItem = aForm.lsvRefNos.Items(0)
@@ -71,7 +71,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub SignWithNet_SendsASignedSubmission()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             ChooseReport(aForm, "T1;buy;100")
             Assert.Equal({"Επιλογή Πιστοποιητικού"}, Click(aForm.btnNETSign, PickFirstCertificate))
             Dim aResults As String = ServiceResults(aForm.lsvRefNos.Items(0).Text)
@@ -82,7 +82,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub SendUnsigned_SendsTheFileText()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             ChooseReport(aForm, "T1;buy;100")
             Click(aForm.btnSendData)
             Dim aResults As String = ServiceResults(aForm.lsvRefNos.Items(0).Text)
@@ -96,7 +96,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub CheckStatus_UpdatesConditionAndIcon()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             ChooseReport(aForm, "T1;buy;100")
             Click(aForm.btnSendData)
             aForm.lsvRefNos.Items(0).Selected = True
@@ -107,7 +107,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub GetResults_SavesTheFileAndRemovesTheRow()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             ChooseReport(aForm, "T1;buy;100")
             Click(aForm.btnSendData)
             Dim aRefNo As String = aForm.lsvRefNos.Items(0).Text
@@ -124,7 +124,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub ChooseFolder_SetsItAndMakesItsSubfolders()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             Dim aFolder As String = ChooseFolder(aForm)
             Assert.Equal(aFolder & "\", aForm.txtSaveDir.Text)
             Assert.True(Directory.Exists(Path.Combine(aFolder, "Logs")))
@@ -134,7 +134,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub ExportMessages_WritesEveryLine()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             Dim aFolder As String = ChooseFolder(aForm)
             Click(aForm.btnCheckServiceStatus)
             Click(aForm.btnCheckServiceStatus)
@@ -148,7 +148,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub SaveList_WritesRefnoAndConditionLines()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             Dim aFolder As String = ChooseFolder(aForm)
             Invoke(aForm, "AddNewRef", "TRS000101", "0")
             Invoke(aForm, "AddNewRef", "TRS000102", "5")
@@ -161,7 +161,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub LoadList_ReadsTheRows()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             aForm.txtSaveDir.Text = NewFolder()
             Dim aList As String = Path.Combine(aForm.txtSaveDir.Text, "list.txt")
             File.WriteAllLines(aList, {"TRS000201;0", "TRS000202;4"})
@@ -174,7 +174,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub ReadMessage_ShowsTheLine()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             Click(aForm.btnCheckServiceStatus)
             Invoke(aForm.lstinfo, "OnClick", EventArgs.Empty)
             Assert.Equal(aForm.lstinfo.Items(0).ToString(), aForm.lblInfo.Text)
@@ -185,13 +185,13 @@ Public Class JobTests
     <Fact>
     Public Sub Exit_KeepsTheSettingsForTheNextStart()
         Dim aFolder As String = NewFolder() & "\"
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             aForm.txtReportingFirmIdentification.Text = "FIRMGRAAXXX"
             aForm.txtReportingFirmSubmissionKey.Text = "R0000000042"
             aForm.txtSaveDir.Text = aFolder
             aForm.Close()
         End Using
-        Using aForm As v = OpenForm(False)
+        Using aForm As frmMain = OpenForm(False)
             Assert.Equal({ServiceUrl, "FIRMGRAAXXX", "R0000000042", aFolder},
                          {aForm.txtTRSWSDL.Text, aForm.txtReportingFirmIdentification.Text, aForm.txtReportingFirmSubmissionKey.Text, aForm.txtSaveDir.Text})
         End Using

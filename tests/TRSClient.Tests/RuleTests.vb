@@ -11,7 +11,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub PrepareSubmissionXML_SignedUnsignedAndBlank()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             Dim aSubmission As New XmlDocument
             aSubmission.LoadXml(Invoke(aForm, "PrepareSubmissionXML", "U0lHTkVE", CByte(1)))
             Assert.Equal("EXMPGRAAXXX", aSubmission.SelectSingleNode("/EKSubmission/ReportingFirmIdentification").InnerText)
@@ -25,7 +25,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub FixPath_EndsWithOneBackslash()
-        Using aForm As New v
+        Using aForm As New frmMain
             Assert.Equal("C:\Data\", aForm.FixPath(" C:\Data "))
             Assert.Equal("C:\Data\", aForm.FixPath("C:\Data\"))
         End Using
@@ -33,7 +33,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub ConditionIcon_IsZeroBelowFourAndOneFromFour()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             Invoke(aForm, "AddNewRef", "TRS000401", "3")
             Invoke(aForm, "AddNewRef", "TRS000402", "4")
             Assert.Equal({"TRS000401;3;0", "TRS000402;4;1"}, Rows(aForm))
@@ -45,7 +45,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub GetResults_RefusesRowsBelowFourAndRemovesOnlySavedRows()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             ChooseReport(aForm, "T1;buy;100")
             Click(aForm.btnSendData)
             Click(aForm.btnSendData)
@@ -71,7 +71,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub LoadList_YesReplacesNoAddsCancelLeaves()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             Dim aFolder As String = ChooseFolder(aForm)
             Invoke(aForm, "AddNewRef", "TRS000301", "0")
             Invoke(aForm, "AddNewRef", "TRS000302", "4")
@@ -89,7 +89,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub MissingInput_IsRefusedWithAMessage()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             Assert.Equal({"Open", "Πρέπει να επιλέξτε αρχείο!!!"}, Click(aForm.btnSelectFile, DialogResult.Cancel))
             For Each aSend As Button In {aForm.btnCAPICOMSign, aForm.btnNETSign, aForm.btnSendData}
                 Assert.Equal({NO_FILE}, Click(aSend))
@@ -111,7 +111,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub ServiceErrors_ReachTheMessages()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             Invoke(aForm, "AddNewRef", "TRS999999", "0")
             aForm.lsvRefNos.Items(0).Selected = True
             Assert.EndsWith("Error:Unknown submission reference: TRS999999", Click(aForm.btnCheckStatus).Single())
@@ -131,7 +131,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub SigningFailures_GiveTheReasonAndSendNothing()
-        Using aForm As v = OpenForm()
+        Using aForm As frmMain = OpenForm()
             ChooseReport(aForm, "T1;buy;100")
             Assert.Equal({"Επιλογή Πιστοποιητικού", "btnNETSign_Click.Ανεπιτυχής προσπάθεια υπογραφής!No certificate was chosen."},
                          Click(aForm.btnNETSign, DialogResult.Cancel))

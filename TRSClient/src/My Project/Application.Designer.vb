@@ -1,6 +1,6 @@
 Namespace My
 
-    'The application's start: v is the main form, and the program ends when it closes.
+    'The application's start: frmMain is the main form, and the program ends when it closes.
     Partial Friend Class MyApplication
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
@@ -13,7 +13,7 @@ Namespace My
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.TRSClient.v
+            Me.MainForm = Global.TRSClient.frmMain
         End Sub
     End Class
 End Namespace

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class v
+Partial Class frmMain
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -23,7 +23,7 @@ Partial Class v
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(v))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMain))
         Me.txtFileContent = New System.Windows.Forms.TextBox()
         Me.btnSelectFile = New System.Windows.Forms.Button()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -364,7 +364,7 @@ Partial Class v
         Me.Signer.Size = New System.Drawing.Size(130, 26)
         Me.Signer.TabIndex = 30
         '
-        'v
+        'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -398,7 +398,7 @@ Partial Class v
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.btnSelectFile)
         Me.Controls.Add(Me.txtFileContent)
-        Me.Name = "v"
+        Me.Name = "frmMain"
         Me.Text = "TRS Client"
         CType(Me.Signer, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Microsoft.Win32
 
-Public Class v
+Public Class frmMain
     ''' <summary>
     ''' Every new submission starts in condition 0 (CONDITION_INITIAL) and keeps icon 0 until a
     ''' status check raises its condition.
@@ -693,13 +693,13 @@ Public Class v
         End With
     End Sub
 
-    Private Sub v_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Settings are written on every close and read back in v_Load, so the last values used
-        ' carry over to the next run.
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Settings are written on every close and read back in frmMain_Load, so the last values
+        ' used carry over to the next run.
         RegistryEntries(False)
     End Sub
 
-    Private Sub v_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         RegistryEntries(True)
     End Sub
 
