@@ -34,11 +34,11 @@ Public Class frmMain
             If C.CheckServiceCondition(txtTRSWSDL.Text.Trim, xmlDoc) Then
                 ' The button turns light green (255,192,255,192) when the service answered and
                 ' light red when it did not.
-                btnCheckServiceStatus.BackColor = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+                btnCheckServiceStatus.BackColor = Color.FromArgb(255, 192, 255, 192)
                 Me.Text = "TRS Client - " & xmlDoc
                 AddInfoItem("SYSTEM OK." + xmlDoc)
             Else
-                btnCheckServiceStatus.BackColor = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+                btnCheckServiceStatus.BackColor = Color.FromArgb(255, 255, 128, 128)
                 Me.Text = "TRS Client"
                 MsgBox("btnCheckServiceStatus_Click" & vbCrLf & C.ErrMessage)
                 AddInfoItem("btnCheckServiceStatus_Click - " + C.ErrMessage)
@@ -318,9 +318,9 @@ Public Class frmMain
                 sRef = lsvRefNos.SelectedItems(i).Text
                 sCondition = lsvRefNos.SelectedItems(i).SubItems(1).Text
                 Dim xmlDoc As String = ""
-                ' CONDITION_FIRST_VALID is 4; rows below it are refused one by one, and the other
-                ' selected rows still go ahead.
-                If IsNumeric(sCondition) AndAlso CInt(sCondition) >= 4 Then
+                ' Rows below CONDITION_FIRST_VALID are refused one by one, and the other selected
+                ' rows still go ahead.
+                If IsNumeric(sCondition) AndAlso CInt(sCondition) >= CONDITION_FIRST_VALID Then
                     If C.GetSubmisionResults(txtTRSWSDL.Text.Trim, sRef, xmlDoc) Then
                         AddInfoItem(lsvRefNos.SelectedItems(i).Text + " Submission Results Received")
                         If SaveResultFile(sRef, xmlDoc) Then
