@@ -18,11 +18,9 @@ namespace MSCAPICOMSignerV2
         /// </summary>
         private void Init()
         {
-            IConnectionPoint tmpConnectionPoint = null;
-            Guid g = new Guid(new byte[] { 0x51, 0x1d, 0x15, 0xbe, 0x60, 0x40, 0x03, 0x4d, 0x97, 0x77, 0x6f, 0xf0, 0xf9, 0x9b, 0xb9, 0x51 });
+            Guid g = typeof(__MSCAPICOMWrapperV2).GUID;
 
-            m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmpConnectionPoint);
-            m_ConnectionPoint = (IConnectionPoint)tmpConnectionPoint;
+            m_ConnectionPointContainer.FindConnectionPoint(ref g, out m_ConnectionPoint);
             m_aEventSinkHelpers = new ArrayList();
         }
 
